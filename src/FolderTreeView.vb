@@ -160,6 +160,9 @@ Public Class FolderTreeView
 
     Private Sub SetNodeProperties(pFolder As Folder, pNode As TreeNode)
         pNode.Tag = pFolder
+        Dim images As ImageSelectorResponse = ImageSelector.GetImageIndexForFolder(pFolder)
+        pNode.ImageIndex = images.ImageIndex
+        pNode.SelectedImageIndex = images.SelectedImageIndex
         ' The later checks win: Information over Encrypted over Compressed.
         If (pFolder.Compressed) Then
             pNode.ForeColor = Drawing.Color.Blue
