@@ -63,6 +63,8 @@ Public Class FolderTreeView
     Private Sub UpdateTreeViewDelegate(pFolder As Folder, pPathToSelect As Folder, pDisplayFilter As DisplayFilter)
         Try
             UpdateStatusBar("Updating tree...")
+            ' Mono keeps a removed node selected, and the selection by path below then fails.
+            mFoldersTreeView.SelectedNode = Nothing
             mFoldersTreeView.Nodes.Clear()
             mFoldersTreeView.HideSelection = False
             mFoldersTreeView.ImageList = mTreeImages
