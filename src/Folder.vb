@@ -37,9 +37,11 @@ Public Class Folder
             With pDirectory
                 mPath = .FullName
                 mName = .Name
-                mCompressed = (.Attributes And FileAttributes.Compressed) = FileAttributes.Compressed
-                mEncrypted = (.Attributes And FileAttributes.Encrypted) = FileAttributes.Encrypted
-                If (.Attributes And FileAttributes.ReparsePoint) = FileAttributes.ReparsePoint Then
+                ' Unlike .Attributes, this throws for a folder that is not there.
+                Dim lAttributes As FileAttributes = IO.File.GetAttributes(mPath)
+                mCompressed = (lAttributes And FileAttributes.Compressed) = FileAttributes.Compressed
+                mEncrypted = (lAttributes And FileAttributes.Encrypted) = FileAttributes.Encrypted
+                If (lAttributes And FileAttributes.ReparsePoint) = FileAttributes.ReparsePoint Then
                     Return
                 End If
                 For Each lFile As FileInfo In .GetFiles()
