@@ -95,4 +95,49 @@ Public Class WindowTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OkInTheFilterOptionsRecomputesTheTotalsAndRebuildsTheTree()
+        Using lTree As New TestTree
+            UseWindow({lTree.Root},
+                Sub(pWindow)
+                    pWindow.mnuFolderSizeBytes.PerformClick()
+                    ' The dialog is modal: a timer answers it.
+                    Dim lTimer As New Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler lTimer.Tick,
+                        Sub()
+                            Dim lDialog As frmFilterOptions = Application.OpenForms.OfType(Of frmFilterOptions).LastOrDefault()
+                            If lDialog Is Nothing OrElse Not lDialog.Visible Then Return
+                            lTimer.Stop()
+                            lDialog.chkRegEx.Checked = True
+                            lDialog.cboRegEx.Text = "\.txt$"
+                            lDialog.chkOnlyFoldersWithVisibleFiles.Checked = True
+                            lDialog.cmdOK.PerformClick()
+                        End Sub
+                    lTimer.Start()
+                    pWindow.mnuFilterOptions.PerformClick()
+                    Dim lRootNode As TreeNode = pWindow.tvwFolders.Nodes(0)
+                    Assert.EndsWith(" (150)", lRootNode.Text)
+                    Assert.Equal({"docs (50)"}, lRootNode.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                    Assert.Same(lRootNode, pWindow.tvwFolders.SelectedNode)
+                    Assert.Equal({"docs", "a.txt"}, pWindow.lvwFiles.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CopyToClipboardPutsTheSelectedFoldersTreeThere()
+        Using lTree As New TestTree
+            UseWindow({lTree.Root},
+                Sub(pWindow)
+                    pWindow.mnuFolderSizeBytes.PerformClick()
+                    pWindow.mnuCopyToClipboard.PerformClick()
+                    Dim lLines As String() = Clipboard.GetText().Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
+                    Assert.EndsWith(" (3150)", lLines(0))
+                    Assert.Contains(vbTab & "docs (3050)", lLines)
+                    Assert.Contains(vbTab & vbTab & "old (50)", lLines)
+                    Assert.Equal(5, lLines.Length)
+                End Sub)
+        End Using
+    End Sub
+
 End Class
