@@ -1,5 +1,3 @@
-Imports System.IO
-
 <DebuggerDisplay("Path = {Path}")>
 Public Class Folder
 

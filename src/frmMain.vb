@@ -1,7 +1,3 @@
-Imports System.ComponentModel
-Imports System.IO
-Imports System.Runtime.CompilerServices
-
 ''' <summary>
 ''' The main window: analyses a folder, or the whole computer, off the window's thread and shows
 ''' it in the folder tree and the file list. A folder given on the command line is analysed at

@@ -1,6 +1,3 @@
-Imports ElraVan.Common
-Imports Microsoft.Win32
-
 Public Class CommonTests
 
     <Fact>

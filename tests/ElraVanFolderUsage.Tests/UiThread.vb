@@ -1,6 +1,3 @@
-Imports System.Runtime.ExceptionServices
-Imports System.Threading
-
 ''' <summary>
 ''' Under Mono, Invoke from another thread reaches a window only on the first thread that showed
 ''' one, so every form of these tests is made and used on this one thread.

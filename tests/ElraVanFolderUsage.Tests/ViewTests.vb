@@ -1,6 +1,3 @@
-Imports System.Globalization
-Imports System.Threading
-
 ''' <summary>
 ''' The tree, the list, the size units and the clipboard text, on controls of a shown form.
 ''' </summary>

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Runtime.ExceptionServices
-
 ''' <summary>
 ''' Starts the program as its start does, with a folder as the argument, and uses its window.
 ''' </summary>

@@ -1,5 +1,3 @@
-Imports ElraVan.FolderUsage
-Imports Microsoft.VisualBasic.FileIO
 Namespace Global.ElraVan.Common
 	Public Class FileUtilities
 		Private mLastErrorDescription As String = String.Empty

@@ -1,4 +1,3 @@
-Imports System.Collections
 Namespace Global.ElraVan.Common
 	''' <summary>
 	''' Compares two ListView rows by the text of one column. Blank cells count as 0 in numeric

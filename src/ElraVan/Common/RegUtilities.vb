@@ -1,4 +1,3 @@
-Imports Microsoft.Win32
 Namespace Global.ElraVan.Common
 	''' <summary>
 	''' Works on full key names such as "HKEY_CURRENT_USER\Software\...".
