@@ -32,10 +32,8 @@ Namespace Global.ElraVan.Common
 			Dim lTextY As String = CType(y, ListViewItem).SubItems(mColumn).Text
 			Dim lResult As Integer
 			Select Case mSortType
-				Case SortType.StLong
+				Case SortType.StLong, SortType.StInteger
 					lResult = ToLong(lTextX).CompareTo(ToLong(lTextY))
-				Case SortType.StInteger
-					lResult = CInt(ToLong(lTextX)).CompareTo(CInt(ToLong(lTextY)))
 				Case Else
 					lResult = String.Compare(lTextX, lTextY, StringComparison.CurrentCultureIgnoreCase)
 			End Select
