@@ -170,11 +170,12 @@ Friend Class frmFilterOptions
                 End If
                 .SmallerThanEnabled = Me.txtSmallerThan.Enabled
                 If .SmallerThanEnabled Then
-                    Dim i_smallerThen As Long
-                    If Long.TryParse(Me.txtSmallerThan.Text, i_smallerThen) Then
-                        ' Kilobytes are stored as bytes: typing 5 stores 5120. Text that is not a
-                        ' whole number stores 0 but leaves the filter enabled.
-                        .SmallerThanValue = (i_smallerThen * 1024)
+                    Dim i_smallerThen As Double
+                    If Double.TryParse(Me.txtSmallerThan.Text, i_smallerThen) Then
+                        ' Kilobytes are stored as bytes: typing 5 stores 5120, and the 1.5 that
+                        ' Load shows for 1536 bytes stores 1536 again. Text that is not a number
+                        ' stores 0 but leaves the filter enabled.
+                        .SmallerThanValue = CLng(i_smallerThen * 1024)
                     Else
                         .SmallerThanValue = 0
                     End If
@@ -183,9 +184,9 @@ Friend Class frmFilterOptions
                 End If
                 .LargerThanEnabled = Me.txtLargerThan.Enabled
                 If .LargerThanEnabled Then
-                    Dim i_largerThen As Long
-                    If Long.TryParse(Me.txtLargerThan.Text, i_largerThen) Then
-                        .LargerThanValue = (i_largerThen * 1024)
+                    Dim i_largerThen As Double
+                    If Double.TryParse(Me.txtLargerThan.Text, i_largerThen) Then
+                        .LargerThanValue = CLng(i_largerThen * 1024)
                     Else
                         .LargerThanValue = 0
                     End If

@@ -61,6 +61,17 @@ Public Class FilterTests
                 End Using
                 Assert.True(lFilter.LargerThanEnabled)
                 Assert.False(lFilter.SmallerThanEnabled)
+
+                ' Limits that are not whole kilobytes show as fractions, and OK keeps them.
+                lFilter.SmallerThanEnabled = True
+                lFilter.SmallerThanValue = 1536
+                lFilter.LargerThanValue = 1536
+                Using lDialog As New frmFilterOptions(lFilter)
+                    lDialog.Show()
+                    lDialog.cmdOK.PerformClick()
+                End Using
+                Assert.Equal(1536L, lFilter.SmallerThanValue)
+                Assert.Equal(1536L, lFilter.LargerThanValue)
             End Sub)
     End Sub
 
