@@ -247,7 +247,7 @@ Public Class FolderTreeView
     End Sub
 
     ''' <summary>
-    ''' Returns the deepest node whose path is a prefix of pPath. For a tree C:\ &gt; C:\Data
+    ''' Returns the deepest node whose path is pPath or a folder above it. For a tree C:\ &gt; C:\Data
     ''' &gt; C:\Data\Old and pPath C:\Data\Old\x, it returns C:\Data\Old. This lets a removed or
     ''' filtered folder resolve to its nearest shown ancestor.
     ''' </summary>
@@ -259,7 +259,7 @@ Public Class FolderTreeView
             Return Nothing
         ElseIf (pPath = currFolder.Path) Then
             Return pFolderNode
-        ElseIf (pPath.StartsWith(currFolder.Path) OrElse currFolder.IsComputer) Then
+        ElseIf (pPath.StartsWith(currFolder.Path.TrimEnd(IO.Path.DirectorySeparatorChar) & IO.Path.DirectorySeparatorChar) OrElse currFolder.IsComputer) Then
             bestFit = pFolderNode
             currFolder = bestFit.Tag
         Else

@@ -59,6 +59,8 @@ Public Class ViewTests
     Public Sub AfterAFolderDeleteTheNearestRemainingAncestorIsSelected()
         UiThread.Run(
             Sub()
+                ' A sibling whose name begins the deleted folder's name is not its ancestor.
+                IO.Directory.CreateDirectory(IO.Path.Combine(mTree.Root, "docs", "ol"))
                 Dim lRoot As Folder = mTree.Read()
                 Dim lDocs As Folder = TestTree.Child(lRoot, "docs")
                 Dim lOld As Folder = TestTree.Child(lDocs, "old")
