@@ -65,13 +65,13 @@ Friend Class frmFilterOptions
             End If
             ' The presets are added after the saved pattern is put into Text, so the saved pattern
             ' stays shown. (?i) makes each preset match regardless of case.
-            Me.cboRegEx.Items.Add("(?i).(doc|docx)$")
-            Me.cboRegEx.Items.Add("(?i).(xls|xlsx)$")
-            Me.cboRegEx.Items.Add("(?i).(jpg|jpeg)$")
-            Me.cboRegEx.Items.Add("(?i).(avi|mpg|mpeg|mkv)$")
-            Me.cboRegEx.Items.Add("(?i).*\.bat")
-            Me.cboRegEx.Items.Add("(?i).mp3$")
-            Me.cboRegEx.Items.Add("(?i).txt$")
+            Me.cboRegEx.Items.Add("(?i)\.(doc|docx)$")
+            Me.cboRegEx.Items.Add("(?i)\.(xls|xlsx)$")
+            Me.cboRegEx.Items.Add("(?i)\.(jpg|jpeg)$")
+            Me.cboRegEx.Items.Add("(?i)\.(avi|mpg|mpeg|mkv)$")
+            Me.cboRegEx.Items.Add("(?i).*\.bat$")
+            Me.cboRegEx.Items.Add("(?i)\.mp3$")
+            Me.cboRegEx.Items.Add("(?i)\.txt$")
             Me.cboRegEx.Items.Add("(?i)^Backup of")
             ' This option has no editor to enable, so it is copied over whatever its state.
             Me.chkOnlyFoldersWithVisibleFiles.Checked = .FoldersWithVisibleFiles
