@@ -165,7 +165,9 @@ Public Class FolderTreeView
         Dim images As ImageSelectorResponse = ImageSelector.GetImageIndexForFolder(pFolder)
         pNode.ImageIndex = images.ImageIndex
         pNode.SelectedImageIndex = images.SelectedImageIndex
-        ' The later checks win: Information over Encrypted over Compressed.
+        ' The later checks win: Information over Encrypted over Compressed. A refreshed node
+        ' starts again from the tree's own colour.
+        pNode.ForeColor = Drawing.Color.Empty
         If (pFolder.Compressed) Then
             pNode.ForeColor = Drawing.Color.Blue
         End If
