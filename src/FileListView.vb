@@ -228,6 +228,7 @@ Public Class FileListView           'Responsible for the file list view
             ' the list keeps insertion order: folders first, then files.
             mFiles.ListViewItemSorter = mSorter
         Catch ex As Exception
+            MsgBox(String.Format("{0}.{1}: {2}", Me.GetType.FullName, MethodInfo.GetCurrentMethod().Name, ex.Message))
         Finally
             mFiles.EndUpdate()
         End Try
@@ -386,6 +387,7 @@ Public Class FileListView           'Responsible for the file list view
                 End If
             End If
         Catch ex As Exception
+            MsgBox(String.Format("{0}.{1}: {2}", Me.GetType.FullName, MethodInfo.GetCurrentMethod().Name, ex.Message))
         End Try
     End Sub
 

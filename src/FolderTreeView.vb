@@ -82,7 +82,7 @@ Public Class FolderTreeView
                 SelectNodeFromPath(pPathToSelect)
             End If
         Catch ex As Exception
-            ' ignore errors
+            MsgBox(String.Format("{0}.{1}: {2}", Me.GetType().FullName, Reflection.MethodBase.GetCurrentMethod().Name, ex.Message))
         Finally
             mFoldersTreeView.EndUpdate()
             mFoldersTreeView.Update()
