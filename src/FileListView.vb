@@ -129,12 +129,12 @@ Public Class FileListView           'Responsible for the file list view
         If mFiles.Columns.Count > 0 Then
             ' This assumes all seven columns from a previous fill exist. Column 2 is skipped
             ' because it is always kept at width 0.
-            colNameWidth = mFiles.Columns(0).Width
-            colSizeWidth = mFiles.Columns(1).Width
-            colSubFoldersWidth = mFiles.Columns(3).Width
-            colFilesWidth = mFiles.Columns(4).Width
-            colTypeWidth = mFiles.Columns(5).Width
-            colTimeWidth = mFiles.Columns(6).Width
+            colNameWidth = mFiles.Columns(cNameColPos).Width
+            colSizeWidth = mFiles.Columns(cSizeColPos).Width
+            colSubFoldersWidth = mFiles.Columns(cSubFoldersColPos).Width
+            colFilesWidth = mFiles.Columns(cFilesColPos).Width
+            colTypeWidth = mFiles.Columns(cItemType).Width
+            colTimeWidth = mFiles.Columns(cInformationColPos).Width
         Else        'use default column width
             colNameWidth = 160
             colSizeWidth = 90
@@ -150,7 +150,7 @@ Public Class FileListView           'Responsible for the file list view
             ' are sorted once rather than on every Add.
             .ListViewItemSorter = Nothing
             .View = View.Details       'mode = show details
-            .FullRowSelect = -1        'true
+            .FullRowSelect = True
             .HideSelection = False
 
             .SmallImageList = mTreeImages
@@ -269,8 +269,8 @@ Public Class FileListView           'Responsible for the file list view
             End If
         End With
 
-        ' Only folders get image 0. File items keep the default index and show no image.
-        tListViewItem.ImageIndex = 0
+        ' Only folders get the folder image. File items keep the default index and show no image.
+        tListViewItem.ImageIndex = ImageSelector.cFolderImage
         ' The Tag holds the model object. Selection, open and delete code tell files from folders
         ' by the Tag's type.
         tListViewItem.Tag = pFolder

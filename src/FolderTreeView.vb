@@ -68,9 +68,9 @@ Public Class FolderTreeView
             mFoldersTreeView.Nodes.Clear()
             mFoldersTreeView.HideSelection = False
             mFoldersTreeView.ImageList = mTreeImages
-            ' Image 0 is for unselected nodes, image 1 for the selected node.
-            mFoldersTreeView.ImageIndex = 0
-            mFoldersTreeView.SelectedImageIndex = 1
+            ' The folder image is for unselected nodes, the open folder image for the selected node.
+            mFoldersTreeView.ImageIndex = ImageSelector.cFolderImage
+            mFoldersTreeView.SelectedImageIndex = ImageSelector.cOpenFolderImage
             ' Lets the emptied tree and the status text repaint before the long rebuild.
             Windows.Forms.Application.DoEvents()
             If pFolder IsNot Nothing Then
