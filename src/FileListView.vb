@@ -104,7 +104,7 @@ Public Class FileListView           'Responsible for the file list view
         Dim hdrName As ColumnHeader
         Dim colNameWidth As Integer
         Dim colTypeWidth As Integer
-        Dim colTimeWidth As Integer
+        Dim colInformationWidth As Integer
 
         Dim hdrType As ColumnHeader
 
@@ -134,14 +134,14 @@ Public Class FileListView           'Responsible for the file list view
             colSubFoldersWidth = mFiles.Columns(cSubFoldersColPos).Width
             colFilesWidth = mFiles.Columns(cFilesColPos).Width
             colTypeWidth = mFiles.Columns(cItemType).Width
-            colTimeWidth = mFiles.Columns(cInformationColPos).Width
+            colInformationWidth = mFiles.Columns(cInformationColPos).Width
         Else        'use default column width
             colNameWidth = 160
             colSizeWidth = 90
             colSubFoldersWidth = 50
             colFilesWidth = 50
             colTypeWidth = 50
-            colTimeWidth = 100
+            colInformationWidth = 100
         End If
 
         With mFiles
@@ -198,7 +198,7 @@ Public Class FileListView           'Responsible for the file list view
 
         With hdrInformation
             .Text = "Information"
-            .Width = colTimeWidth
+            .Width = colInformationWidth
         End With
 
         ' After a refill, the next click on any column starts with a descending sort again.
@@ -369,18 +369,18 @@ Public Class FileListView           'Responsible for the file list view
                 MsgBox("Select one file!")
                 Return
             End If
-            Dim tSelectedRows As ListViewItem = tListViewItems.Item(0)
-            If Not tSelectedRows Is Nothing Then
-                If TypeOf tSelectedRows.Tag Is File Then
-                    Dim tFile As File = CType(tSelectedRows.Tag, File)
+            Dim tSelectedRow As ListViewItem = tListViewItems.Item(0)
+            If Not tSelectedRow Is Nothing Then
+                If TypeOf tSelectedRow.Tag Is File Then
+                    Dim tFile As File = CType(tSelectedRow.Tag, File)
                     If Not tFile Is Nothing Then
                         ShellDoc(tFile.FullName, tFile.Path)
                     End If
                 End If
                 ' A folder row is not shelled. Its path is handed to the display information
                 ' object instead.
-                If TypeOf tSelectedRows.Tag Is Folder Then
-                    Dim tFolder As Folder = CType(tSelectedRows.Tag, Folder)
+                If TypeOf tSelectedRow.Tag Is Folder Then
+                    Dim tFolder As Folder = CType(tSelectedRow.Tag, Folder)
                     If Not tFolder Is Nothing Then
                         mDisplayInformation.SelectFolder(tFolder.Path)
                     End If
