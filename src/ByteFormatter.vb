@@ -7,10 +7,8 @@ Public Class ByteFormatter
 #Region "Public Methoden"
 
     Public Function FormatSize(pSize As Long) As String Implements ISizeFormatter.FormatSize
-        Dim lResult As String
         ' Plain digits with no unit or thousands separator; negative sizes keep their minus sign.
-        lResult = pSize.ToString
-        Return lResult
+        Return pSize.ToString
     End Function
 
 #End Region

@@ -148,15 +148,13 @@ Public Class FolderTreeView
     End Function
 
     Private Function CreateTreeNode(pFolder As Folder, pSizeFormatter As ISizeFormatter, pNodeType As NodeType) As TreeNode
-        Dim disp As String = pFolder.DisplayInformation(pSizeFormatter)
-        Dim newNode As New TreeNode(disp)
+        Dim newNode As New TreeNode(pFolder.DisplayInformation(pSizeFormatter))
         SetNodeProperties(pFolder, newNode)
         Return newNode
     End Function
 
     Public Sub UpdateTreeNode(pFolder As Folder, pNode As TreeNode, pSizeFormatter As ISizeFormatter)
-        Dim disp As String = pFolder.DisplayInformation(pSizeFormatter)
-        pNode.Text = disp
+        pNode.Text = pFolder.DisplayInformation(pSizeFormatter)
         SetNodeProperties(pFolder, pNode)
     End Sub
 

@@ -14,8 +14,7 @@ Friend Class frmFilterOptions
     End Sub
 
     Private Sub frmFilterOptions_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim i_dummyDisplayFilter = Me.m_DisplayFilter
-        With i_dummyDisplayFilter
+        With Me.m_DisplayFilter
             If .CreatedBeforeEnabled Then
                 Me.chkCreatedBefore.Checked = True
                 Me.dtpCreatedBefore.Value = .CreatedBeforeValue
